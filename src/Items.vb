@@ -39,6 +39,30 @@ Imports System.Drawing.Drawing2D
 
     End Sub
 
+    ''' <summary>
+    ''' Ends the item at (x, y): Rectangle holds prevPoint to currPoint, widened by the pen width.
+    ''' </summary>
+    Public Sub SetPoint(ByVal x As Integer, ByVal y As Integer, ByVal size As Integer, ByVal clr As Color, ByVal filled As Boolean)
+        currPoint = New Point(x, y)
+        Width = size
+        Color = clr
+        IsFilled = filled
+        Rectangle = System.Drawing.Rectangle.FromLTRB(Math.Min(prevPoint.X, x), Math.Min(prevPoint.Y, y), _
+            Math.Max(prevPoint.X, x), Math.Max(prevPoint.Y, y))
+        Rectangle.Inflate(size, size)
+    End Sub
+
+End Class
+
+''' <summary>
+''' Marks where a replay pauses. It draws nothing.
+''' </summary>
+<Serializable()> Public Class StopPoint
+    Inherits GraphicsItem
+
+    Public Overrides Sub Draw(ByVal graphics As Graphics)
+    End Sub
+
 End Class
 <Serializable()> Public Class GraphicsArc
     Inherits GraphicsItem

@@ -286,6 +286,43 @@ Partial Public Class frmBoard
         Return Nothing
     End Function
 
+    ''' <summary>
+    ''' Selects an installed pack, lists its maps and icons and loads the map; False where the pack
+    ''' or the map is not installed.
+    ''' </summary>
+    Private Function SetPackAndMap(ByVal p As String, ByVal m As String) As Boolean
+        Dim MapPath As String = My.Application.Info.DirectoryPath & "\Map Packs\" & p & "\Maps\" & m
+        If Not PackPresent(p) Or Not File.Exists(MapPath) Then
+            MsgBox("The map " & m & " of pack " & p & " is not installed.", , "Missing map")
+            Return False
+        End If
+        strSelectedPack = p
+        strPreviewPack = p
+        strSelectedMap = m
+        PopulateMapsNIcons(p)
+        DrawingBox1.LoadMap(MapPath)
+        Return True
+    End Function
+
+    Friend Sub Zoom1()
+        SetZoom(1)
+    End Sub
+
+    Friend Sub Zoom2()
+        SetZoom(2)
+    End Sub
+
+    ''' <summary>
+    ''' Alone the zoom is always set; in a session only the admin sets it, and for everyone.
+    ''' </summary>
+    Private Sub SetZoom(ByVal z As Byte)
+        If myClient.tcpClient.Connected Then
+            If Not myPerson.IsAdmin Then Exit Sub
+            SendtoServer(Protocol.Zoom, z)
+        End If
+        DrawingBox1.Zoom(z)
+    End Sub
+
     Private Sub DrawStrat(ByVal myStrat As Strat)
         If SetPackAndMap(myStrat.Pack, myStrat.Map) Then
 
