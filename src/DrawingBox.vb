@@ -59,6 +59,11 @@ Public Class DrawingBox
     Private prevPos, curPos As Point
     Private tempCurs As Cursor
 
+    Public Sub New()
+        ' Selectable, so that DrawingBox1_MouseEnter can focus the board and it gets the wheel.
+        SetStyle(ControlStyles.Selectable, True)
+    End Sub
+
     Private Sub DoMousePaint(ByVal e As System.Windows.Forms.MouseEventArgs)
         Dim tempGraphics As GraphicsItem
         Select Case GraphicTool
@@ -716,11 +721,12 @@ Public Class DrawingBox
         'LoadMap with no arguments (sendtoserver) a slient image clear happens locally
         If Not Image Is Nothing Then
             Image.Dispose()
+            Image = Nothing
         End If
         Application.DoEvents()
 
         If strMap <> "" Then
-            Using myMap As New Bitmap(strMap)
+            Using myMap As New Bitmap(strMap.Replace("\", Path.DirectorySeparatorChar))
                 Dim myPicMap As Bitmap
                 myPicMap = New Bitmap(myMap.Width, myMap.Height, Imaging.PixelFormat.Format32bppRgb)
                 Width = myMap.Width

@@ -50,7 +50,7 @@ Partial Public Class frmBoard
 #Region "Form Loading"
 
     Private Sub Form1_Load(ByVal sender As System.Object, _
-            ByVal e As System.EventArgs)
+            ByVal e As System.EventArgs) Handles Me.Load
 
         'Reads and populates pack list
         Dim packdir As New DirectoryInfo(My.Application.Info.DirectoryPath & "\Map Packs\")

@@ -11,7 +11,7 @@ Public Class frmPreview
         If picPreview.Image IsNot Nothing Then
             picPreview.Image.Dispose()
         End If
-        bPreview = CType(Bitmap.FromFile(strPath), Bitmap)
+        bPreview = CType(Bitmap.FromFile(strPath.Replace("\", IO.Path.DirectorySeparatorChar)), Bitmap)
         picPreview.Image = bPreview
     End Sub
 End Class

@@ -55,7 +55,6 @@ Partial Class frmText
         Me.CancelButton = Me.btnCancel
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(39, Byte), Integer), CType(CType(39, Byte), Integer))
         Me.ClientSize = New System.Drawing.Size(212, 61)
         Me.Controls.Add(Me.txtInput)
         Me.Controls.Add(Me.btnOK)
