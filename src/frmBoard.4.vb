@@ -1791,7 +1791,7 @@ Partial Public Class frmBoard
     Private Sub optLStyleDot_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optLStyleDot.CheckedChanged
         DrawingBox1.btLineStyle = 2
     End Sub
-    Private Sub mnuSaveStrat_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSaveStrat.Click
+    Private Sub mnuSaveStrat_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSaveStrat.Click, SaveToolStripMenuItem.Click
         Dim mPath As String = My.Application.Info.DirectoryPath & "\Strats\"
         Dim mReturn As DialogResult
         SaveDialog.InitialDirectory = mPath
@@ -1896,11 +1896,11 @@ Partial Public Class frmBoard
         Return True
     End Function
 
-    Friend Sub Zoom1()
+    Friend Sub Zoom1() Handles x1.Click
         SetZoom(1)
     End Sub
 
-    Friend Sub Zoom2()
+    Friend Sub Zoom2() Handles x2.Click
         SetZoom(2)
     End Sub
 
@@ -1939,6 +1939,128 @@ Partial Public Class frmBoard
 
     Private Sub tvMapList_AfterSelect(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles tvMapList.AfterSelect
 
+    End Sub
+
+    Const ImageFilter As String = "Images (*.png;*.jpg;*.jpeg;*.bmp;*.gif)|*.png;*.jpg;*.jpeg;*.bmp;*.gif"
+    Dim strPreviewFile As String
+
+    Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
+        Me.Close()
+    End Sub
+
+    Private Sub mnuOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOpen.Click
+        OpenDialog.Filter = ImageFilter
+        If OpenDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            DrawingBox1.LoadMap(OpenDialog.FileName)
+        End If
+    End Sub
+
+    Private Sub toolZoom_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles toolZoom.ButtonClick
+        If DrawingBox1.ZoomF = 1 Then
+            Zoom2()
+        Else
+            Zoom1()
+        End If
+    End Sub
+
+    Private Sub mnuVault_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuVault.Click
+        frmVault.Show(Me)
+    End Sub
+
+    Private Sub mnuAddToShared_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAddToShared.Click
+        OpenDialog.Filter = ImageFilter
+        If OpenDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            Dim mapName As String = Path.GetFileName(OpenDialog.FileName)
+            File.Copy(OpenDialog.FileName, My.Application.Info.DirectoryPath & "\Shared\" & mapName, True)
+            If Not lstShared.Items.Contains(mapName) Then lstShared.Items.Add(mapName)
+        End If
+    End Sub
+
+    Private Sub mnuSharedLoad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSharedLoad.Click
+        If lstShared.SelectedItem IsNot Nothing Then
+            DrawingBox1.LoadMap(My.Application.Info.DirectoryPath & "\Shared\" & lstShared.SelectedItem.ToString)
+        End If
+    End Sub
+
+    Private Sub mnuSharedRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSharedRemove.Click
+        If lstShared.SelectedItem IsNot Nothing Then
+            File.Delete(My.Application.Info.DirectoryPath & "\Shared\" & lstShared.SelectedItem.ToString)
+            lstShared.Items.Remove(lstShared.SelectedItem)
+        End If
+    End Sub
+
+    Private Sub lstShared_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lstShared.MouseUp
+        If e.Button = MouseButtons.Right Then
+            Dim i As Integer = lstShared.IndexFromPoint(e.Location)
+            If i <> ListBox.NoMatches Then
+                lstShared.SelectedIndex = i
+                mnuShared.Show(lstShared, e.Location)
+            End If
+        End If
+    End Sub
+
+    Private Sub List_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstShared.MouseEnter, tvMapList.MouseEnter
+        CType(sender, Control).Focus()
+    End Sub
+
+    Private Sub List_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstShared.MouseLeave, tvMapList.MouseLeave
+        frmPreview.Close()
+    End Sub
+
+    Private Sub tvMapList_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles tvMapList.MouseMove
+        Dim n As TreeNode = tvMapList.GetNodeAt(e.Location)
+        If n Is Nothing OrElse n.Tag = "folder" Then
+            ShowPreview("", tvMapList, e)
+        Else
+            ShowPreview(My.Application.Info.DirectoryPath & "\Map Packs\" & strPreviewPack & "\Maps\" & n.Tag, tvMapList, e)
+        End If
+    End Sub
+
+    Private Sub lstShared_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lstShared.MouseMove
+        Dim i As Integer = lstShared.IndexFromPoint(e.Location)
+        If i = ListBox.NoMatches Then
+            ShowPreview("", lstShared, e)
+        Else
+            ShowPreview(My.Application.Info.DirectoryPath & "\Shared\" & lstShared.Items(i).ToString, lstShared, e)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' While Preview is checked, shows the map beside the mouse; over nothing it closes the preview.
+    ''' </summary>
+    Private Sub ShowPreview(ByVal strPath As String, ByVal c As Control, ByVal e As MouseEventArgs)
+        If chkPreview.Checked And strPath <> "" Then
+            If strPath <> strPreviewFile Or Not frmPreview.Visible Then
+                frmPreview.LoadPreview(strPath)
+                strPreviewFile = strPath
+            End If
+            frmPreview.Location = c.PointToScreen(e.Location) + New Size(20, 10)
+            frmPreview.Show()
+        Else
+            frmPreview.Close()
+        End If
+    End Sub
+
+    Private Sub chkPreview_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkPreview.CheckedChanged
+        If Not chkPreview.Checked Then frmPreview.Close()
+    End Sub
+
+    Private Sub lblPacks_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblPacks.Click
+        lstShared.Hide()
+        tvPacks.Show()
+    End Sub
+
+    Private Sub lblShared_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblShared.Click
+        tvPacks.Hide()
+        lstShared.Show()
+    End Sub
+
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click, Button3.Click
+        pnlConnect.Hide()
+    End Sub
+
+    Private Sub mnuLauncherUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLauncherUpdate.Click
+        Process.Start("http://www.product-site.example")
     End Sub
 
 End Class

@@ -58,6 +58,8 @@ Public Module Board
                                 dialog = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.Modal)
                                 Return dialog IsNot Nothing
                             End Function), "no dialog was shown")
+        ' Mono's file dialog lists its folder on a thread of its own: let that end first.
+        Thread.Sleep(1000)
         Ui(Sub() answer(dialog))
         Form.EndInvoke(done)
     End Sub
@@ -74,11 +76,15 @@ Public Module Board
         Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(Controls(c)))
     End Function
 
+    ''' <summary>Raises an event on a control, as Windows Forms does.</summary>
+    Public Sub Raise(ByVal c As Control, ByVal kind As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod("On" & kind, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {e})
+    End Sub
+
     ''' <summary>Raises a mouse event on a control, as a mouse does.</summary>
     Public Sub Mouse(ByVal c As Control, ByVal kind As String, ByVal x As Integer, ByVal y As Integer, _
             Optional ByVal button As MouseButtons = MouseButtons.Left, Optional ByVal delta As Integer = 0)
-        GetType(Control).GetMethod("On" & kind, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, _
-            New Object() {New MouseEventArgs(button, 1, x, y, delta)})
+        Raise(c, kind, New MouseEventArgs(button, 1, x, y, delta))
     End Sub
 
     ''' <summary>A left-button stroke on the board from one point to another.</summary>
