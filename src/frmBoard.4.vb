@@ -1570,6 +1570,7 @@ Partial Public Class frmBoard
         Me.txtConnectError.Location = New System.Drawing.Point(10, 208)
         Me.txtConnectError.Size = New System.Drawing.Size(370, 20)
         Me.txtConnectError.ReadOnly = True
+        Me.txtConnectError.BackColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
         Me.txtConnectError.Visible = False
         Me.txtConnectError.Name = "txtConnectError"
         '
