@@ -20,14 +20,14 @@ Public Class frmPackInstall
         LoadXML(xIcons, "http://www.mapvault.example/vault/icons.php?ID=" & strID)
 
         FolderCreate(basePath)
-        FolderCreate(basePath & "maps\")
+        FolderCreate(basePath & "Maps\")
         FolderCreate(basePath & "icons\")
 
         pbar.Show()
 
 
         DownloadFiles(baseURL & strID & ".xml", basePath & strID & ".xml")
-        DownloadFiles(baseURL & "maps/", basePath & "maps\", xMaps.Item("maps").ChildNodes)
+        DownloadFiles(baseURL & "maps/", basePath & "Maps\", xMaps.Item("maps").ChildNodes)
         DownloadFiles(baseURL & "icons/", basePath & "icons\", xIcons.Item("icons").ChildNodes)
 
         lblStatus.Text = "finalizing install..."
