@@ -78,7 +78,7 @@ Public Class SessionTests
             End Try
             Assert.ThrowsAny(Of Exception)(Sub() guest.Read(Protocol.Person))
         End Using
-        Assert.True(WaitFor(Function() Form.pnlConnect.Visible AndAlso Form.tsSocket.Text = "Disconnected"))
+        Assert.True(WaitFor(Function() Form.pnlConnect.Visible AndAlso Form.tsSocket.Text = "Disconnected" AndAlso Not Form.bgWrkrClientReceive.IsBusy))
     End Sub
 
     <Fact>
@@ -120,7 +120,7 @@ Public Class SessionTests
         Finally
             server.Stop()
         End Try
-        Assert.True(WaitFor(Function() Form.pnlConnect.Visible AndAlso Not Form.myClient.tcpClient.Connected))
+        Assert.True(WaitFor(Function() Form.pnlConnect.Visible AndAlso Not Form.bgWrkrClientReceive.IsBusy))
         Ui(Sub() Form.DrawingBox1.Zoom(1))
     End Sub
 
