@@ -72,7 +72,7 @@ Public Class DrawingBox
                 myPen.prevPoint = prevPoint
                 myPen.currPoint = e.Location
                 prevPoint = e.Location
-                myPen.SetPoint(e.X, e.Y, GraphicSizePen, GraphicColor, True)
+                myPen.SetPoint(e.X, e.Y, GraphicSizePen, Color.FromArgb(frmBoard.sldAlphaPen.Value, GraphicColor), True)
                 tempGraphics = myPen
 
                 'GRAPHIC CIRCLE

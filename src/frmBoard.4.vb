@@ -721,14 +721,14 @@ Partial Public Class frmBoard
         '
         'Label10
         '
-        Me.Label10.Location = New System.Drawing.Point(3, 43)
+        Me.Label10.Location = New System.Drawing.Point(3, 53)
         Me.Label10.Size = New System.Drawing.Size(45, 18)
         Me.Label10.Text = "Alpha"
         Me.Label10.Name = "Label10"
         '
         'sldAlphaPen
         '
-        Me.sldAlphaPen.Location = New System.Drawing.Point(50, 40)
+        Me.sldAlphaPen.Location = New System.Drawing.Point(50, 50)
         Me.sldAlphaPen.Size = New System.Drawing.Size(150, 30)
         Me.sldAlphaPen.Minimum = 0
         Me.sldAlphaPen.Maximum = 255
@@ -738,7 +738,7 @@ Partial Public Class frmBoard
         '
         'lblAlphaPen
         '
-        Me.lblAlphaPen.Location = New System.Drawing.Point(205, 43)
+        Me.lblAlphaPen.Location = New System.Drawing.Point(205, 53)
         Me.lblAlphaPen.Size = New System.Drawing.Size(40, 18)
         Me.lblAlphaPen.Text = "100%"
         Me.lblAlphaPen.Name = "lblAlphaPen"
@@ -769,14 +769,14 @@ Partial Public Class frmBoard
         '
         'Label8
         '
-        Me.Label8.Location = New System.Drawing.Point(3, 43)
+        Me.Label8.Location = New System.Drawing.Point(3, 53)
         Me.Label8.Size = New System.Drawing.Size(45, 18)
         Me.Label8.Text = "Alpha"
         Me.Label8.Name = "Label8"
         '
         'sldAlphaLine
         '
-        Me.sldAlphaLine.Location = New System.Drawing.Point(50, 40)
+        Me.sldAlphaLine.Location = New System.Drawing.Point(50, 50)
         Me.sldAlphaLine.Size = New System.Drawing.Size(150, 30)
         Me.sldAlphaLine.Minimum = 0
         Me.sldAlphaLine.Maximum = 255
@@ -786,7 +786,7 @@ Partial Public Class frmBoard
         '
         'lblAlphaLine
         '
-        Me.lblAlphaLine.Location = New System.Drawing.Point(205, 43)
+        Me.lblAlphaLine.Location = New System.Drawing.Point(205, 53)
         Me.lblAlphaLine.Size = New System.Drawing.Size(40, 18)
         Me.lblAlphaLine.Text = "100%"
         Me.lblAlphaLine.Name = "lblAlphaLine"
@@ -801,35 +801,35 @@ Partial Public Class frmBoard
         'optSCapNone
         '
         Me.optSCapNone.Location = New System.Drawing.Point(36, 2)
-        Me.optSCapNone.Size = New System.Drawing.Size(70, 18)
+        Me.optSCapNone.Size = New System.Drawing.Size(60, 18)
         Me.optSCapNone.Text = "None"
         Me.optSCapNone.Checked = True
         Me.optSCapNone.Name = "optSCapNone"
         '
         'optSCapArrow
         '
-        Me.optSCapArrow.Location = New System.Drawing.Point(106, 2)
-        Me.optSCapArrow.Size = New System.Drawing.Size(70, 18)
+        Me.optSCapArrow.Location = New System.Drawing.Point(96, 2)
+        Me.optSCapArrow.Size = New System.Drawing.Size(65, 18)
         Me.optSCapArrow.Text = "Arrow"
         Me.optSCapArrow.Name = "optSCapArrow"
         '
         'optSCapDiamond
         '
-        Me.optSCapDiamond.Location = New System.Drawing.Point(176, 2)
-        Me.optSCapDiamond.Size = New System.Drawing.Size(70, 18)
+        Me.optSCapDiamond.Location = New System.Drawing.Point(161, 2)
+        Me.optSCapDiamond.Size = New System.Drawing.Size(80, 18)
         Me.optSCapDiamond.Text = "Diamond"
         Me.optSCapDiamond.Name = "optSCapDiamond"
         '
         'optSCapRound
         '
-        Me.optSCapRound.Location = New System.Drawing.Point(246, 2)
-        Me.optSCapRound.Size = New System.Drawing.Size(70, 18)
+        Me.optSCapRound.Location = New System.Drawing.Point(241, 2)
+        Me.optSCapRound.Size = New System.Drawing.Size(75, 18)
         Me.optSCapRound.Text = "Round"
         Me.optSCapRound.Name = "optSCapRound"
         '
         'pnlCapStart
         '
-        Me.pnlCapStart.Location = New System.Drawing.Point(3, 72)
+        Me.pnlCapStart.Location = New System.Drawing.Point(3, 95)
         Me.pnlCapStart.Size = New System.Drawing.Size(320, 22)
         Me.pnlCapStart.Name = "pnlCapStart"
         Me.pnlCapStart.Controls.Add(Me.Label14)
@@ -848,35 +848,35 @@ Partial Public Class frmBoard
         'optECapNone
         '
         Me.optECapNone.Location = New System.Drawing.Point(36, 2)
-        Me.optECapNone.Size = New System.Drawing.Size(70, 18)
+        Me.optECapNone.Size = New System.Drawing.Size(60, 18)
         Me.optECapNone.Text = "None"
         Me.optECapNone.Checked = True
         Me.optECapNone.Name = "optECapNone"
         '
         'optECapArrow
         '
-        Me.optECapArrow.Location = New System.Drawing.Point(106, 2)
-        Me.optECapArrow.Size = New System.Drawing.Size(70, 18)
+        Me.optECapArrow.Location = New System.Drawing.Point(96, 2)
+        Me.optECapArrow.Size = New System.Drawing.Size(65, 18)
         Me.optECapArrow.Text = "Arrow"
         Me.optECapArrow.Name = "optECapArrow"
         '
         'optECapDiamond
         '
-        Me.optECapDiamond.Location = New System.Drawing.Point(176, 2)
-        Me.optECapDiamond.Size = New System.Drawing.Size(70, 18)
+        Me.optECapDiamond.Location = New System.Drawing.Point(161, 2)
+        Me.optECapDiamond.Size = New System.Drawing.Size(80, 18)
         Me.optECapDiamond.Text = "Diamond"
         Me.optECapDiamond.Name = "optECapDiamond"
         '
         'optECapRound
         '
-        Me.optECapRound.Location = New System.Drawing.Point(246, 2)
-        Me.optECapRound.Size = New System.Drawing.Size(70, 18)
+        Me.optECapRound.Location = New System.Drawing.Point(241, 2)
+        Me.optECapRound.Size = New System.Drawing.Size(75, 18)
         Me.optECapRound.Text = "Round"
         Me.optECapRound.Name = "optECapRound"
         '
         'Panel2
         '
-        Me.Panel2.Location = New System.Drawing.Point(3, 96)
+        Me.Panel2.Location = New System.Drawing.Point(3, 119)
         Me.Panel2.Size = New System.Drawing.Size(320, 22)
         Me.Panel2.Name = "Panel2"
         Me.Panel2.Controls.Add(Me.Label18)
@@ -895,35 +895,35 @@ Partial Public Class frmBoard
         'optLStyleSolid
         '
         Me.optLStyleSolid.Location = New System.Drawing.Point(36, 2)
-        Me.optLStyleSolid.Size = New System.Drawing.Size(70, 18)
+        Me.optLStyleSolid.Size = New System.Drawing.Size(60, 18)
         Me.optLStyleSolid.Text = "Solid"
         Me.optLStyleSolid.Checked = True
         Me.optLStyleSolid.Name = "optLStyleSolid"
         '
         'optLStyleDash
         '
-        Me.optLStyleDash.Location = New System.Drawing.Point(106, 2)
-        Me.optLStyleDash.Size = New System.Drawing.Size(70, 18)
+        Me.optLStyleDash.Location = New System.Drawing.Point(96, 2)
+        Me.optLStyleDash.Size = New System.Drawing.Size(65, 18)
         Me.optLStyleDash.Text = "Dash"
         Me.optLStyleDash.Name = "optLStyleDash"
         '
         'optLStyleDot
         '
-        Me.optLStyleDot.Location = New System.Drawing.Point(176, 2)
-        Me.optLStyleDot.Size = New System.Drawing.Size(70, 18)
+        Me.optLStyleDot.Location = New System.Drawing.Point(161, 2)
+        Me.optLStyleDot.Size = New System.Drawing.Size(80, 18)
         Me.optLStyleDot.Text = "Dot"
         Me.optLStyleDot.Name = "optLStyleDot"
         '
         'optLStyleDotDash
         '
-        Me.optLStyleDotDash.Location = New System.Drawing.Point(246, 2)
-        Me.optLStyleDotDash.Size = New System.Drawing.Size(70, 18)
+        Me.optLStyleDotDash.Location = New System.Drawing.Point(241, 2)
+        Me.optLStyleDotDash.Size = New System.Drawing.Size(75, 18)
         Me.optLStyleDotDash.Text = "DotDash"
         Me.optLStyleDotDash.Name = "optLStyleDotDash"
         '
         'Panel3
         '
-        Me.Panel3.Location = New System.Drawing.Point(3, 120)
+        Me.Panel3.Location = New System.Drawing.Point(3, 143)
         Me.Panel3.Size = New System.Drawing.Size(320, 22)
         Me.Panel3.Name = "Panel3"
         Me.Panel3.Controls.Add(Me.Label16)
@@ -958,14 +958,14 @@ Partial Public Class frmBoard
         '
         'Label22
         '
-        Me.Label22.Location = New System.Drawing.Point(3, 43)
+        Me.Label22.Location = New System.Drawing.Point(3, 53)
         Me.Label22.Size = New System.Drawing.Size(45, 18)
         Me.Label22.Text = "Alpha"
         Me.Label22.Name = "Label22"
         '
         'sldAlphaCircle
         '
-        Me.sldAlphaCircle.Location = New System.Drawing.Point(50, 40)
+        Me.sldAlphaCircle.Location = New System.Drawing.Point(50, 50)
         Me.sldAlphaCircle.Size = New System.Drawing.Size(150, 30)
         Me.sldAlphaCircle.Minimum = 0
         Me.sldAlphaCircle.Maximum = 255
@@ -975,21 +975,21 @@ Partial Public Class frmBoard
         '
         'lblAlphaCircle
         '
-        Me.lblAlphaCircle.Location = New System.Drawing.Point(205, 43)
+        Me.lblAlphaCircle.Location = New System.Drawing.Point(205, 53)
         Me.lblAlphaCircle.Size = New System.Drawing.Size(40, 18)
         Me.lblAlphaCircle.Text = "50%"
         Me.lblAlphaCircle.Name = "lblAlphaCircle"
         '
         'Label26
         '
-        Me.Label26.Location = New System.Drawing.Point(3, 78)
+        Me.Label26.Location = New System.Drawing.Point(3, 98)
         Me.Label26.Size = New System.Drawing.Size(45, 18)
         Me.Label26.Text = "Border"
         Me.Label26.Name = "Label26"
         '
         'lblCircleColorBorder
         '
-        Me.lblCircleColorBorder.Location = New System.Drawing.Point(50, 75)
+        Me.lblCircleColorBorder.Location = New System.Drawing.Point(50, 95)
         Me.lblCircleColorBorder.Size = New System.Drawing.Size(40, 18)
         Me.lblCircleColorBorder.Text = ""
         Me.lblCircleColorBorder.BackColor = System.Drawing.Color.Black
@@ -1022,14 +1022,14 @@ Partial Public Class frmBoard
         '
         'Label20
         '
-        Me.Label20.Location = New System.Drawing.Point(3, 43)
+        Me.Label20.Location = New System.Drawing.Point(3, 53)
         Me.Label20.Size = New System.Drawing.Size(45, 18)
         Me.Label20.Text = "Alpha"
         Me.Label20.Name = "Label20"
         '
         'sldAlphaArc
         '
-        Me.sldAlphaArc.Location = New System.Drawing.Point(50, 40)
+        Me.sldAlphaArc.Location = New System.Drawing.Point(50, 50)
         Me.sldAlphaArc.Size = New System.Drawing.Size(150, 30)
         Me.sldAlphaArc.Minimum = 0
         Me.sldAlphaArc.Maximum = 255
@@ -1039,21 +1039,21 @@ Partial Public Class frmBoard
         '
         'lblAlphaArc
         '
-        Me.lblAlphaArc.Location = New System.Drawing.Point(205, 43)
+        Me.lblAlphaArc.Location = New System.Drawing.Point(205, 53)
         Me.lblAlphaArc.Size = New System.Drawing.Size(40, 18)
         Me.lblAlphaArc.Text = "50%"
         Me.lblAlphaArc.Name = "lblAlphaArc"
         '
         'Label17
         '
-        Me.Label17.Location = New System.Drawing.Point(3, 78)
+        Me.Label17.Location = New System.Drawing.Point(3, 98)
         Me.Label17.Size = New System.Drawing.Size(45, 18)
         Me.Label17.Text = "Border"
         Me.Label17.Name = "Label17"
         '
         'lblArcColorBorder
         '
-        Me.lblArcColorBorder.Location = New System.Drawing.Point(50, 75)
+        Me.lblArcColorBorder.Location = New System.Drawing.Point(50, 95)
         Me.lblArcColorBorder.Size = New System.Drawing.Size(40, 18)
         Me.lblArcColorBorder.Text = ""
         Me.lblArcColorBorder.BackColor = System.Drawing.Color.Black

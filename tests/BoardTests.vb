@@ -33,6 +33,7 @@ Public Class BoardTests
         Ui(Sub()
                Form.toolClear.PerformClick()
                Form.toolPen.PerformClick()
+               Form.sldAlphaPen.Value = 128
                Stroke(10, 10, 60, 60)
                Form.toolLine.PerformClick()
                Form.optECapArrow.Checked = True
@@ -61,7 +62,7 @@ Public Class BoardTests
                        End Sub)
         Ui(Sub()
                Dim items As ArrayList = box.GraphicsItems
-               Assert.IsType(Of GraphicsPen)(items(0))
+               Assert.Equal(128, CType(items(0), GraphicsPen).Color.A)
                Dim line As GraphicsLine = items.OfType(Of GraphicsLine)().Single()
                Assert.Equal(New Point(200, 100), line.endPoint)
                Assert.Equal(20, line.btEndCap)
