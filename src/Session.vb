@@ -55,3 +55,18 @@ End Class
     Public Zoom As Byte
     Public StratObjects As ArrayList
 End Class
+
+''' <summary>
+''' Lets a strat file make only the types that a strat holds: the Strat, its list of drawings and
+''' their points, rectangles and colours. Any other type stops the reading.
+''' </summary>
+Public Class StratBinder
+    Inherits Runtime.Serialization.SerializationBinder
+
+    Public Overrides Function BindToType(ByVal assemblyName As String, ByVal typeName As String) As Type
+        Dim t As Type = Type.GetType(typeName & ", " & assemblyName)
+        If t Is GetType(Strat) Or t Is GetType(ArrayList) Or t Is GetType(Point) Or t Is GetType(Rectangle) _
+            Or t Is GetType(Color) Or (t IsNot Nothing AndAlso t.IsSubclassOf(GetType(GraphicsItem))) Then Return t
+        Throw New Runtime.Serialization.SerializationException("A strat holds no " & typeName & ".")
+    End Function
+End Class

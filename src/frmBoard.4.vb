@@ -1812,7 +1812,6 @@ Partial Public Class frmBoard
             If Not SaveDialog.FileName = "" Then
                 Dim myPath As String = SaveDialog.FileName
                 Dim binFormatter As BinaryFormatter
-                Dim myOpener As FileStream
                 Dim myStrat As New Strat
                 With myStrat
                     .Pack = strSelectedPack
@@ -1821,11 +1820,11 @@ Partial Public Class frmBoard
                     .StratObjects = DrawingBox1.GraphicsItems
                 End With
 
-                myOpener = New FileStream(myPath, FileMode.Create)
-                binFormatter = New BinaryFormatter
+                Using myOpener As New FileStream(myPath, FileMode.Create)
+                    binFormatter = New BinaryFormatter
 
-                binFormatter.Serialize(myOpener, myStrat)
-                myOpener.Close()
+                    binFormatter.Serialize(myOpener, myStrat)
+                End Using
             End If
         End If
 
@@ -1861,14 +1860,20 @@ Partial Public Class frmBoard
 
                 Dim mFile As String = OpenDialog.FileName
                 Dim objBinaryFormatter As BinaryFormatter
-                Dim objFileStream As FileStream
-                objFileStream = New FileStream(mFile, FileMode.Open)
+                Try
+                    Using objFileStream As New FileStream(mFile, FileMode.Open)
 
-                objBinaryFormatter = New BinaryFormatter()
-                Dim myObjOnDisk As Strat
-                myObjOnDisk = CType(objBinaryFormatter.Deserialize(objFileStream), Strat)
-                objFileStream.Close()
-                Return myObjOnDisk
+                        objBinaryFormatter = New BinaryFormatter()
+                        ' A strat may come from someone else: only the types of a strat are made.
+                        objBinaryFormatter.Binder = New StratBinder()
+                        Dim myObjOnDisk As Strat
+                        myObjOnDisk = CType(objBinaryFormatter.Deserialize(objFileStream), Strat)
+                        Return myObjOnDisk
+                    End Using
+                Catch ex As Exception
+                    MsgBox(ex.Message, , "QuateTra: Load Strat failure")
+                    Return Nothing
+                End Try
             Else
                 Return Nothing
             End If

@@ -49,18 +49,22 @@ Public Module Board
         Return True
     End Function
 
-    ''' <summary>Runs open on the board's thread, answers the modal form that it shows, and waits for open to end.</summary>
-    Public Sub Modal(ByVal open As Action, ByVal answer As Action(Of Form))
+    ''' <summary>Runs open on the board's thread, answers the modal forms that it shows in turn, and waits for open to end.</summary>
+    Public Sub Modal(ByVal open As Action, ByVal ParamArray answers() As Action(Of Form))
         Start()
         Dim done As IAsyncResult = Form.BeginInvoke(open)
-        Dim dialog As Form = Nothing
-        Assert.True(WaitFor(Function()
-                                dialog = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.Modal)
-                                Return dialog IsNot Nothing
-                            End Function), "no dialog was shown")
-        ' Mono's file dialog lists its folder on a thread of its own: let that end first.
-        Thread.Sleep(1000)
-        Ui(Sub() answer(dialog))
+        Dim answered As New List(Of Form)
+        For Each answer As Action(Of Form) In answers
+            Dim dialog As Form = Nothing
+            Assert.True(WaitFor(Function()
+                                    dialog = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.Modal AndAlso Not answered.Contains(f))
+                                    Return dialog IsNot Nothing
+                                End Function), "no dialog was shown")
+            ' Mono's file dialog lists its folder on a thread of its own: let that end first.
+            Thread.Sleep(1000)
+            Ui(Sub() answer(dialog))
+            answered.Add(dialog)
+        Next
         Form.EndInvoke(done)
     End Sub
 

@@ -148,6 +148,22 @@ Public Class BoardTests
                Assert.Equal(New Point(200, 20), CType(Form.DrawingBox1.GraphicsItems.Item(0), GraphicsLine).endPoint)
                Mouse(Form.DrawingBox1, "MouseWheel", 50, 50, MouseButtons.None, -120)
            End Sub)
+        ' A strat file that holds any other type is refused with a message, and the board stays usable.
+        Dim other As String = Folder & "Strats/other.strat"
+        Using f As New FileStream(other, FileMode.Create)
+            Call New Runtime.Serialization.Formatters.Binary.BinaryFormatter().Serialize(f, _
+                New Strat With {.Pack = "900", .Map = "plain.png", .StratObjects = New ArrayList From {New Person}})
+        End Using
+        Dim title As String = ""
+        Modal(Sub() Form.mnuLoadStrat.PerformClick(), Choose(other), Sub(dialog)
+                                                                          title = dialog.Text
+                                                                          dialog.Close()
+                                                                      End Sub)
+        Assert.Equal("QuateTra: Load Strat failure", title)
+        Ui(Sub()
+               Assert.Equal("hill.png", Form.strSelectedMap)
+               Assert.True(Form.DrawingBox1.Enabled)
+           End Sub)
     End Sub
 
     <Fact>
