@@ -267,11 +267,11 @@ Public Class DrawingBox
                     myText.blnBold = frmBoard.chkBold.Checked
                     myText.blnItalic = frmBoard.chkItalic.Checked
                     myText.blnUnderline = frmBoard.chkUnderline.Checked
-                    myText.Rectangle.X = 0
-                    myText.Rectangle.Y = 0
-                    myText.Rectangle.Width = Width
-                    myText.Rectangle.Height = Height
                     myText.Color = GraphicColor
+                    ' Drawing sets Rectangle to the text's bounds: an eraser elsewhere leaves it.
+                    Using b As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(b)
+                        myText.Draw(g)
+                    End Using
                     tempGraphics = myText
                     frmBoard.CountObjects()
                 Else

@@ -333,11 +333,11 @@ Partial Public Class frmBoard
 
     'Replay
     Private Sub toolReplay_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        If myClient.tcpClient.Connected = True Then
+        If myClient.tcpClient.Connected = True And myPerson.IsAdmin = False Then
             'If connected then only allow admin to initiate replay
-            If myPerson.IsAdmin = False Then Exit Sub
+            Exit Sub
         Else
-            'Not connected so sketchpad can be in use or replay
+            'Not connected, or the admin, so sketchpad can be in use or replay
             If tmrReplay.Enabled = False Then
                 'sketchpad is in use
                 If ReplayItems.Count = 0 Then
@@ -361,11 +361,11 @@ Partial Public Class frmBoard
     End Sub
 
     Private Sub toolReplay_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles toolReplay.ButtonClick
-        If myClient.tcpClient.Connected = True Then
+        If myClient.tcpClient.Connected = True And myPerson.IsAdmin = False Then
             'If connected then only allow admin to initiate replay
-            If myPerson.IsAdmin = False Then Exit Sub
+            Exit Sub
         Else
-            'Not connected so sketchpad can be in use or replay
+            'Not connected, or the admin, so sketchpad can be in use or replay
             If tmrReplay.Enabled = False Then
                 'sketchpad is in use
                 If ReplayItems.Count = 0 Then

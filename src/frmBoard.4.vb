@@ -1931,8 +1931,8 @@ Partial Public Class frmBoard
     End Sub
 
     Private Sub toolStop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles toolStop.Click
-        If myClient.tcpClient.Connected Then
-            If myPerson.IsAdmin = False Then Exit Sub
+        If myClient.tcpClient.Connected And myPerson.IsAdmin = False Then
+            Exit Sub
         Else
             Dim s As GraphicsItem
             Dim sp As New StopPoint()

@@ -77,6 +77,29 @@ Public Class SessionTests
                 Ui(Sub() Stroke(10, 10, 100, 10))
                 Assert.Equal(Protocol.EraseAll, guest.Read(Protocol.EraseAll))
                 Assert.Equal(New Point(100, 10), CType(guest.Read(Protocol.Line), GraphicsLine).endPoint)
+                ' The admin replays the board in a session too, pausing at its stop point.
+                Assert.Equal(0, Ui(Function()
+                                       Form.toolStop.PerformClick()
+                                       Form.toolReplay.PerformButtonClick()
+                                       Return Form.DrawingBox1.GraphicsItems.Count
+                                   End Function))
+                Assert.True(WaitFor(Function() Not Form.tmrReplay.Enabled AndAlso Form.DrawingBox1.GraphicsItems.Count = 2))
+                ' A text goes out with its own bounds: an eraser elsewhere, on a board that has not drawn it yet, leaves it.
+                Modal(Sub()
+                          Form.toolText.PerformClick()
+                          Mouse(Form.DrawingBox1, "MouseDown", 150, 100)
+                          Mouse(Form.DrawingBox1, "MouseUp", 150, 100)
+                      End Sub, Sub(dialog)
+                                   CType(dialog, frmText).txtInput.Text = "Go"
+                                   CType(dialog, frmText).btnOK.PerformClick()
+                               End Sub)
+                Dim text As GraphicsText = guest.Read(Protocol.Text)
+                Ui(Sub()
+                       Dim other As New DrawingBox
+                       other.GraphicsItems.Add(text)
+                       other.eraser(New Point(10, 10))
+                       Assert.Single(other.GraphicsItems)
+                   End Sub)
                 guest.Send(Protocol.Pen, Pen)
                 Assert.True(WaitFor(Function() Form.DrawingBox1.GraphicsItems.OfType(Of GraphicsPen)().Any()))
             Finally
