@@ -16,7 +16,7 @@ Public Class frmVault
 
     Private Sub frmVault_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         If LoadVault() Then
-            If xVault.FirstChild.HasChildNodes Then
+            If xVault.HasChildNodes AndAlso xVault.FirstChild.HasChildNodes Then
                 PopulateVault()
             End If
             Exit Sub
@@ -44,8 +44,8 @@ Public Class frmVault
                 Dim srMaster As WebResponse = wrVault.GetResponse
                 Dim xrVault As XmlReader = XmlReader.Create(streamVault, xmlSetting, strURL)
 
-                xrVault.Read()
-                ' The document is loaded only when the first node read is named vault; otherwise
+                xrVault.MoveToContent()
+                ' The document is loaded only when its root element is named vault; otherwise
                 ' xVault stays empty but True is still returned.
                 If xrVault.Name = "vault" Then
                     xVault.Load(xrVault)

@@ -18,6 +18,10 @@ Public Class frmPackInstall
 
         LoadXML(xMaps, "http://www.mapvault.example/vault/maps.php?ID=" & strID)
         LoadXML(xIcons, "http://www.mapvault.example/vault/icons.php?ID=" & strID)
+        If xMaps.Item("maps") Is Nothing Or xIcons.Item("icons") Is Nothing Then
+            lblStatus.Text = "PACK INSTALL FAILED"
+            Exit Sub
+        End If
 
         FolderCreate(basePath)
         FolderCreate(basePath & "Maps\")
@@ -34,6 +38,10 @@ Public Class frmPackInstall
 
         Dim mDoc As New XmlDocument
         LoadXML(mDoc, basePath & strID & ".xml")
+        If mDoc.DocumentElement Is Nothing Then
+            lblStatus.Text = "PACK INSTALL FAILED"
+            Exit Sub
+        End If
 
         frmBoard.xMaster.Item("master_pack_list").AppendChild(frmBoard.xMaster.ImportNode(mDoc.DocumentElement, True))
         frmBoard.xMaster.Save(My.Application.Info.DirectoryPath & "\QuateTra_Packs.xml")
@@ -67,7 +75,7 @@ Public Class frmPackInstall
                 myReader.Read() 'Forces the reader to open the document
                 If myReader.Name <> "" Then
                     xDoc.Load(myReader)
-                    intFiles = intFiles + xDoc.FirstChild.ChildNodes.Count
+                    intFiles = intFiles + xDoc.DocumentElement.ChildNodes.Count
                 End If
 
                 myResponse.Close()
@@ -77,6 +85,8 @@ Public Class frmPackInstall
 
         Catch ex As Exception
             MsgBox(ex.Message)
+            ' A failed request leaves no list from an earlier install behind.
+            xDoc.RemoveAll()
         End Try
     End Sub
 

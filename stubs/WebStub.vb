@@ -141,7 +141,7 @@ Module WebStub
     End Sub
 
     Private Function Xml(ByVal doc As XmlDocument) As Byte()
-        Return Encoding.UTF8.GetBytes(doc.OuterXml)
+        Return Encoding.UTF8.GetBytes("<?xml version=""1.0"" encoding=""UTF-8""?>" & doc.OuterXml)
     End Function
 
 End Module

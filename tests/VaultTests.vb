@@ -32,9 +32,27 @@ Public Class VaultTests
                Assert.Empty(Form.tvMapList.Nodes)
                Assert.Null(Form.DrawingBox1.Image)
                Assert.True(vault.btnInstall.Visible)
-               vault.Close()
            End Sub)
         Assert.False(IO.Directory.Exists(Folder & "Map Packs/102"))
+        ' With the vault out of reach, each failed request is shown and the install stops there.
+        Dim proxy As Net.IWebProxy = Net.WebRequest.DefaultWebProxy
+        Net.WebRequest.DefaultWebProxy = New Net.WebProxy("http://127.0.0.1:1")
+        Try
+            done = Form.BeginInvoke(New Action(Sub() vault.btnInstall.PerformClick()))
+            Assert.True(WaitFor(Function()
+                                    For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm").ToList()
+                                        box.Close()
+                                    Next
+                                    Return Global.QuateTra.My.MyProject.Forms.frmPackInstall.lblStatus.Text = "PACK INSTALL FAILED"
+                                End Function, 30))
+        Finally
+            Net.WebRequest.DefaultWebProxy = proxy
+        End Try
+        Ui(Sub() Global.QuateTra.My.MyProject.Forms.frmPackInstall.Close())
+        Form.EndInvoke(done)
+        Ui(Sub() vault.Close())
+        Assert.False(IO.Directory.Exists(Folder & "Map Packs/102"))
+        Assert.DoesNotContain("<pack_id>102</pack_id>", IO.File.ReadAllText(Folder & "QuateTra_Packs.xml"))
     End Sub
 
 End Class
