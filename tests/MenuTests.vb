@@ -29,6 +29,8 @@ Public Class MenuTests
         Dim file As String = Image(Folder & "disk2/shared.png", 77, 66, Color.Gold)
         Modal(Sub() Form.mnuAddToShared.PerformClick(), Choose(file))
         Assert.True(IO.File.Exists(Folder & "Shared/shared.png"))
+        IO.File.WriteAllText(Folder & "disk2/notes.png", "no image")
+        Modal(Sub() Form.mnuAddToShared.PerformClick(), Choose(Folder & "disk2/notes.png"))
         Ui(Sub()
                Dim list As ListBox = Form.lstShared
                Raise(Form.lblShared, "Click", EventArgs.Empty)
@@ -41,6 +43,10 @@ Public Class MenuTests
                Form.chkPreview.Checked = True
                Mouse(list, "MouseMove", item.X + 5, item.Y + 3, MouseButtons.None)
                Assert.Equal(77, Global.QuateTra.My.MyProject.Forms.frmPreview.picPreview.Image.Width)
+               ' A file that is no image previews empty.
+               Dim notes As Rectangle = list.GetItemRectangle(list.Items.IndexOf("notes.png"))
+               Mouse(list, "MouseMove", notes.X + 5, notes.Y + 3, MouseButtons.None)
+               Assert.Null(Global.QuateTra.My.MyProject.Forms.frmPreview.picPreview.Image)
                Mouse(list, "MouseMove", 5, list.Height - 5, MouseButtons.None)
                Assert.False(Global.QuateTra.My.MyProject.Forms.frmPreview.Visible)
                Form.chkPreview.Checked = False
