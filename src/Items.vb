@@ -265,10 +265,12 @@ End Class
                 g = Nothing
             End If
 
-            Dim bmpMod As New Bitmap(frmBoard.imgListIcons.Images(Me.strIconName))
+            ' The image list hands out a new copy of the icon each time, disposed after this draw.
+            Using bmpMod As Image = frmBoard.imgListIcons.Images(Me.strIconName)
 
-            ' The icon is stretched to Rectangle, which Zoom scales.
-            graphics.DrawImage(bmpMod, Rectangle)
+                ' The icon is stretched to Rectangle, which Zoom scales.
+                graphics.DrawImage(bmpMod, Rectangle)
+            End Using
 
         End Using
     End Sub

@@ -67,7 +67,7 @@ Partial Public Class frmBoard
             'Read the xml file to load the pack list
             ReadMasterList(xml.FullName.ToString)
             'Verify there are entries
-            If xMaster.FirstChild.HasChildNodes Then
+            If xMaster.HasChildNodes AndAlso xMaster.FirstChild.HasChildNodes Then
                 'Add pack list to treeview
                 PopulatePackList()
             End If
@@ -194,6 +194,9 @@ Partial Public Class frmBoard
                 MapPacks.Add(newPack)
             End If
         End If
+
+        'Close the reader
+        xReader.Close()
 
     End Sub
 
@@ -526,9 +529,8 @@ Partial Public Class frmBoard
     Private Sub lblSelectedColor_DoubleClick(ByVal sender As Object, _
         ByVal e As System.EventArgs) Handles lblSelectedColor.DoubleClick
         ColorDialog.FullOpen = True
-        ' The dialog result is not checked. Cancelling leaves ColorDialog.Color at its last value,
-        ' and that value is applied anyway.
-        ColorDialog.ShowDialog()
+        ' Cancelling keeps the colour as it was.
+        If ColorDialog.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
         lblSelectedColor.BackColor = ColorDialog.Color
         DrawingBox1.GraphicColor = ColorDialog.Color
     End Sub
@@ -537,7 +539,7 @@ Partial Public Class frmBoard
     Private Sub lblCircleColorBorder_DoubleClick(ByVal sender As Object, _
         ByVal e As System.EventArgs) Handles lblCircleColorBorder.DoubleClick
         ColorDialog.FullOpen = True
-        ColorDialog.ShowDialog()
+        If ColorDialog.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
         lblCircleColorBorder.BackColor = ColorDialog.Color
     End Sub
 
@@ -545,7 +547,7 @@ Partial Public Class frmBoard
     Private Sub lblArcColorBorder_DoubleClick(ByVal sender As Object, _
         ByVal e As System.EventArgs) Handles lblArcColorBorder.DoubleClick
         ColorDialog.FullOpen = True
-        ColorDialog.ShowDialog()
+        If ColorDialog.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
         lblArcColorBorder.BackColor = ColorDialog.Color
     End Sub
 
