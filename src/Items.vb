@@ -268,8 +268,9 @@ End Class
             ' The image list hands out a new copy of the icon each time, disposed after this draw.
             Using bmpMod As Image = frmBoard.imgListIcons.Images(Me.strIconName)
 
-                ' The icon is stretched to Rectangle, which Zoom scales.
-                graphics.DrawImage(bmpMod, Rectangle)
+                ' The icon is stretched to Rectangle, which Zoom scales; an icon of a pack that is
+                ' not picked now has no image in the list and is left out.
+                If bmpMod IsNot Nothing Then graphics.DrawImage(bmpMod, Rectangle)
             End Using
 
         End Using

@@ -78,6 +78,17 @@ Public Class BoardTests
                Form.toolClear.PerformClick()
                Assert.Empty(box.GraphicsItems)
                Assert.Equal("0", Form.tsObjects.Text)
+               ' An icon of a pack that is not picked now leaves the drawings after it shown.
+               Form.toolIcon.PerformClick()
+               Mouse(box, "MouseDown", 250, 50)
+               Mouse(box, "MouseUp", 250, 50)
+               box.GraphicsItems.OfType(Of GraphicsIcon)().Single().strIconName = "Tank"
+               Form.toolPen.PerformClick()
+               Stroke(10, 10, 60, 60)
+               Using shot As New Bitmap(box.Width, box.Height)
+                   box.DrawToBitmap(shot, New Rectangle(0, 0, box.Width, box.Height))
+                   Assert.NotEqual(Color.Olive.ToArgb, shot.GetPixel(35, 35).ToArgb)
+               End Using
            End Sub)
     End Sub
 
