@@ -284,7 +284,7 @@ Public Class DrawingBox
                     If Token = 1 Or GraphicTool = GraphicTools.IconTool Then
                         Dim myUplink As NetworkStream = frmBoard.myClient.tcpClient.GetStream()
                         Dim myBinWriter As New BinaryWriter(myUplink)
-                        myBinWriter.Write(CByte(10))
+                        myBinWriter.Write(CByte(Protocol.Eraser))
                         myBinWriter.Write(CShort(e.X))
                         myBinWriter.Write(CShort(e.Y))
                         myBinWriter.Flush()
@@ -304,7 +304,7 @@ Public Class DrawingBox
                     Dim myBinWriter As New BinaryWriter(myUplink)
                     Select Case GraphicTool
                         Case GraphicTools.PenTool
-                            myBinWriter.Write(CByte(6))
+                            myBinWriter.Write(CByte(Protocol.Pen))
                             myBinWriter.Write(CInt(tempGraphics.Color.ToArgb))
                             myBinWriter.Write(CShort(tempGraphics.prevPoint.X))
                             myBinWriter.Write(CShort(tempGraphics.prevPoint.Y))
@@ -313,21 +313,21 @@ Public Class DrawingBox
                             myBinWriter.Write(CByte(tempGraphics.Width))
                             myBinWriter.Flush()
                         Case GraphicTools.LineTool
-                            myBinWriter.Write(CByte(7))
+                            myBinWriter.Write(CByte(Protocol.Line))
                             bFormatter.Serialize(myUplink, tempGraphics)
                         Case GraphicTools.CircleTool
-                            myBinWriter.Write(CByte(26))
+                            myBinWriter.Write(CByte(Protocol.Circle))
                             bFormatter.Serialize(myUplink, tempGraphics)
                         Case GraphicTools.ArcTool
-                            myBinWriter.Write(CByte(25))
+                            myBinWriter.Write(CByte(Protocol.Arc))
                             bFormatter.Serialize(myUplink, tempGraphics)
                         Case GraphicTools.TextTool
-                            myBinWriter.Write(CByte(9))
+                            myBinWriter.Write(CByte(Protocol.Text))
                             bFormatter.Serialize(myUplink, tempGraphics)
                             Token = 0
                             frmBoard.SendtoServer(Protocol.notDrawing, Nothing)
                         Case GraphicTools.IconTool
-                            myBinWriter.Write(CByte(8))
+                            myBinWriter.Write(CByte(Protocol.Icon))
                             bFormatter.Serialize(myUplink, tempGraphics)
                     End Select
                     'add to array and invalidate

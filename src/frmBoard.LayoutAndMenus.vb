@@ -1748,49 +1748,49 @@ Partial Public Class frmBoard
 
     End Sub
     Private Sub optSCapNone_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optSCapNone.CheckedChanged
-        DrawingBox1.btStartCap = 0
+        DrawingBox1.btStartCap = Drawing2D.LineCap.Flat
     End Sub
     Private Sub optSCapArrow_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optSCapArrow.CheckedChanged
-        DrawingBox1.btStartCap = 20
+        DrawingBox1.btStartCap = Drawing2D.LineCap.ArrowAnchor
     End Sub
     Private Sub optSCapDiamond_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optSCapDiamond.CheckedChanged
-        DrawingBox1.btStartCap = 19
+        DrawingBox1.btStartCap = Drawing2D.LineCap.DiamondAnchor
     End Sub
     Private Sub optSCapRound_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optSCapRound.CheckedChanged
-        DrawingBox1.btStartCap = 18
+        DrawingBox1.btStartCap = Drawing2D.LineCap.RoundAnchor
     End Sub
 
     Private Sub optECapNone_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optECapNone.CheckedChanged
-        DrawingBox1.btEndCap = 0
+        DrawingBox1.btEndCap = Drawing2D.LineCap.Flat
     End Sub
 
     Private Sub optECapArrow_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optECapArrow.CheckedChanged
-        DrawingBox1.btEndCap = 20
+        DrawingBox1.btEndCap = Drawing2D.LineCap.ArrowAnchor
     End Sub
 
     Private Sub optECapDiamond_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optECapDiamond.CheckedChanged
-        DrawingBox1.btEndCap = 19
+        DrawingBox1.btEndCap = Drawing2D.LineCap.DiamondAnchor
     End Sub
 
     Private Sub optECapRound_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optECapRound.CheckedChanged
-        DrawingBox1.btEndCap = 18
+        DrawingBox1.btEndCap = Drawing2D.LineCap.RoundAnchor
     End Sub
 
     Private Sub optLStyleSolid_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optLStyleSolid.CheckedChanged
-        DrawingBox1.btLineStyle = 0
+        DrawingBox1.btLineStyle = Drawing2D.DashStyle.Solid
     End Sub
 
     Private Sub optLStyleDash_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optLStyleDash.CheckedChanged
-        DrawingBox1.btLineStyle = 1
+        DrawingBox1.btLineStyle = Drawing2D.DashStyle.Dash
     End Sub
 
     Private Sub optLStyleDotDash_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optLStyleDotDash.CheckedChanged
-        DrawingBox1.btLineStyle = 3
+        DrawingBox1.btLineStyle = Drawing2D.DashStyle.DashDot
     End Sub
 
 
     Private Sub optLStyleDot_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optLStyleDot.CheckedChanged
-        DrawingBox1.btLineStyle = 2
+        DrawingBox1.btLineStyle = Drawing2D.DashStyle.Dot
     End Sub
     Private Sub mnuSaveStrat_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSaveStrat.Click, SaveToolStripMenuItem.Click
         Dim mPath As String = My.Application.Info.DirectoryPath & "\Strats\"
