@@ -78,7 +78,7 @@ Partial Public Class frmBoard
         Me.ToolStripSeparator4 = New System.Windows.Forms.ToolStripSeparator
         Me.mnuVault = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.mnuV = New System.Windows.Forms.ToolStripTextBox
+        Me.mnuVersion = New System.Windows.Forms.ToolStripTextBox
         Me.mnuLauncherUpdate = New System.Windows.Forms.ToolStripMenuItem
         Me.OptionsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.AboutToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
@@ -378,11 +378,11 @@ Partial Public Class frmBoard
         Me.ToolsToolStripMenuItem.Text = "&Tools"
         Me.ToolsToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuConnections, Me.ToolStripSeparator4, Me.mnuVault})
         '
-        'mnuV
+        'mnuVersion
         '
-        Me.mnuV.Name = "mnuV"
-        Me.mnuV.ReadOnly = True
-        Me.mnuV.Size = New System.Drawing.Size(150, 23)
+        Me.mnuVersion.Name = "mnuVersion"
+        Me.mnuVersion.ReadOnly = True
+        Me.mnuVersion.Size = New System.Drawing.Size(150, 23)
         '
         'mnuLauncherUpdate
         '
@@ -393,7 +393,7 @@ Partial Public Class frmBoard
         '
         Me.OptionsToolStripMenuItem.Name = "OptionsToolStripMenuItem"
         Me.OptionsToolStripMenuItem.Text = "&Options"
-        Me.OptionsToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuV, Me.mnuLauncherUpdate})
+        Me.OptionsToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuVersion, Me.mnuLauncherUpdate})
         '
         'AboutToolStripMenuItem
         '

@@ -49,7 +49,7 @@ Partial Public Class frmBoard
 
 #Region "Form Loading"
 
-    Private Sub Form1_Load(ByVal sender As System.Object, _
+    Private Sub frmBoard_Load(ByVal sender As System.Object, _
             ByVal e As System.EventArgs) Handles Me.Load
 
         'Reads and populates pack list
@@ -74,7 +74,7 @@ Partial Public Class frmBoard
         End If
 
         'Retrieves host's IP
-        mnuV.Text = "version " & My.Application.Info.Version.ToString
+        mnuVersion.Text = "version " & My.Application.Info.Version.ToString
         Dim address As String = "http://www.boardserver.example/ipstatus.php?action=0"
         Dim temp As String = RetrieveIP(address)
         ' An empty result adds nothing to cboIP.

@@ -62,7 +62,7 @@ Partial Public Class frmBoard
     Friend WithEvents Timer1 As System.Windows.Forms.Timer
     Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents OptionsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents mnuV As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents mnuVersion As System.Windows.Forms.ToolStripTextBox
     Friend WithEvents mnuLauncherUpdate As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents toolZoom As System.Windows.Forms.ToolStripSplitButton
     Friend WithEvents x1 As System.Windows.Forms.ToolStripMenuItem
