@@ -257,10 +257,9 @@ Public Class DrawingBox
                 frmText.ShowDialog()
                 frmText.txtInput.Focus()
 
-                Dim myInfo As String = strInput
-                If myInfo <> "" Then
+                If strInput <> "" Then
                     Dim myText As New GraphicsText()
-                    myText.myString = myInfo
+                    myText.myString = strInput
                     myText.intFontSize = frmBoard.cboTextSize.Text
                     myText.currPoint = e.Location
                     myText.intAlpha = frmBoard.sldAlphaText.Value
@@ -344,9 +343,8 @@ Public Class DrawingBox
     End Sub
 
     Private Sub DrawingBox_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
-        Dim j As MouseButtons = e.Button
 
-        Select Case j
+        Select Case e.Button
             Case MouseButtons.Left
                 'if set to server
                 If frmBoard.myClient.tcpClient.Connected = True Then
@@ -389,9 +387,7 @@ Public Class DrawingBox
 
     Private Sub DrawingBox_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
         Static intCounter As Integer = 1
-        Dim j As MouseButtons = e.Button
-
-        Select Case j
+        Select Case e.Button
             Case MouseButtons.Left
                 'Throttles the drawing on mouse move
                 If intCounter > DrawThrottle Then
@@ -411,7 +407,7 @@ Public Class DrawingBox
 
                 'Do the checking here to set the map back on screen
 
-                Dim MovePoint As Point = New Point(PointToScreen(e.Location))
+                Dim MovePoint As Point = PointToScreen(e.Location)
                 'Performs the map translocation
                 Location = New Point(Location.X + (MovePoint.X - prevPos.X), Location.Y + (MovePoint.Y - prevPos.Y))
                 Refresh()
@@ -427,8 +423,7 @@ Public Class DrawingBox
     End Sub
 
     Private Sub DrawingBox_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
-        Dim j As MouseButtons = e.Button
-        Select Case j
+        Select Case e.Button
             Case MouseButtons.Left
                 'Finishes off the last point of a polygon drawing
                 Select Case GraphicTool
@@ -665,8 +660,8 @@ Public Class DrawingBox
 
         Dim fZoom As Single = CSng(z / ZoomF)
 
-        Width = CInt(CSng(Width * fZoom))
-        Height = CInt(CSng(Height * fZoom))
+        Width = CInt(Width * fZoom)
+        Height = CInt(Height * fZoom)
 
         'loop through all graphic elements and resize accordingly
         For Each gi As GraphicsItem In GraphicsItems
@@ -676,37 +671,37 @@ Public Class DrawingBox
                     Dim myLine As GraphicsLine = CType(gi, GraphicsLine)
                     With myLine
                         'Alter the Variables accordingly
-                        .originPoint.X = CInt(CSng(.originPoint.X * fZoom))
-                        .originPoint.Y = CInt(CSng(.originPoint.Y * fZoom))
-                        .endPoint.X = CInt(CSng(.endPoint.X * fZoom))
-                        .endPoint.Y = CInt(CSng(.endPoint.Y * fZoom))
+                        .originPoint.X = CInt(.originPoint.X * fZoom)
+                        .originPoint.Y = CInt(.originPoint.Y * fZoom)
+                        .endPoint.X = CInt(.endPoint.X * fZoom)
+                        .endPoint.Y = CInt(.endPoint.Y * fZoom)
                     End With
 
                 Case TypeOf (gi) Is GraphicsArc
                     Dim myArc As GraphicsArc = CType(gi, GraphicsArc)
                     With myArc
-                        .point0.X = CInt(CSng(.point0.X * fZoom))
-                        .point0.Y = CInt(CSng(.point0.Y * fZoom))
-                        .point1.X = CInt(CSng(.point1.X * fZoom))
-                        .point1.Y = CInt(CSng(.point1.Y * fZoom))
-                        .InnerRect.X = CInt(CSng(.InnerRect.X * fZoom))
-                        .InnerRect.Y = CInt(CSng(.InnerRect.Y * fZoom))
-                        .InnerRect.Width = CInt(CSng(.InnerRect.Width * fZoom))
-                        .InnerRect.Height = CInt(CSng(.InnerRect.Height * fZoom))
+                        .point0.X = CInt(.point0.X * fZoom)
+                        .point0.Y = CInt(.point0.Y * fZoom)
+                        .point1.X = CInt(.point1.X * fZoom)
+                        .point1.Y = CInt(.point1.Y * fZoom)
+                        .InnerRect.X = CInt(.InnerRect.X * fZoom)
+                        .InnerRect.Y = CInt(.InnerRect.Y * fZoom)
+                        .InnerRect.Width = CInt(.InnerRect.Width * fZoom)
+                        .InnerRect.Height = CInt(.InnerRect.Height * fZoom)
                     End With
                 Case TypeOf (gi) Is GraphicsCircle
                     Dim myCircle As GraphicsCircle = CType(gi, GraphicsCircle)
                     With myCircle
-                        .InnerRect.X = CInt(CSng(.InnerRect.X * fZoom))
-                        .InnerRect.Y = CInt(CSng(.InnerRect.Y * fZoom))
-                        .InnerRect.Width = CInt(CSng(.InnerRect.Width * fZoom))
-                        .InnerRect.Height = CInt(CSng(.InnerRect.Height * fZoom))
-                        .DistLeg = CInt(CSng(.DistLeg * fZoom))
+                        .InnerRect.X = CInt(.InnerRect.X * fZoom)
+                        .InnerRect.Y = CInt(.InnerRect.Y * fZoom)
+                        .InnerRect.Width = CInt(.InnerRect.Width * fZoom)
+                        .InnerRect.Height = CInt(.InnerRect.Height * fZoom)
+                        .DistLeg = CInt(.DistLeg * fZoom)
                     End With
                 Case TypeOf (gi) Is GraphicsText
                     Dim myText As GraphicsText = CType(gi, GraphicsText)
                     With myText
-                        .intFontSize = CInt(CSng(.intFontSize * fZoom))
+                        .intFontSize = CInt(.intFontSize * fZoom)
                     End With
             End Select
             gi.Zoom(fZoom)
@@ -758,8 +753,6 @@ Public Class DrawingBox
         Token = 0
         Application.DoEvents()
         frmBoard.SendtoServer(Protocol.notDrawing, Nothing)
-        Exit Sub
-
     End Sub
 
     Public Sub UploadRequest()

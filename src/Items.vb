@@ -254,25 +254,12 @@ End Class
 
     Public Overrides Sub Draw(ByVal graphics As Graphics)
 
-        Dim d As Integer = CInt(Math.Round(Me.Width / 2))
+        ' The image list hands out a new copy of the icon each time, disposed after this draw.
+        Using bmpMod As Image = frmBoard.imgListIcons.Images(Me.strIconName)
 
-        Using newPen = New Pen(Color.Empty, Width)
-
-            Dim g As System.Windows.Forms.ListViewItem
-            If frmBoard.lvIcons.SelectedItems.Count > 0 Then
-                g = frmBoard.lvIcons.SelectedItems.Item(0)
-            Else
-                g = Nothing
-            End If
-
-            ' The image list hands out a new copy of the icon each time, disposed after this draw.
-            Using bmpMod As Image = frmBoard.imgListIcons.Images(Me.strIconName)
-
-                ' The icon is stretched to Rectangle, which Zoom scales; an icon of a pack that is
-                ' not picked now has no image in the list and is left out.
-                If bmpMod IsNot Nothing Then graphics.DrawImage(bmpMod, Rectangle)
-            End Using
-
+            ' The icon is stretched to Rectangle, which Zoom scales; an icon of a pack that is
+            ' not picked now has no image in the list and is left out.
+            If bmpMod IsNot Nothing Then graphics.DrawImage(bmpMod, Rectangle)
         End Using
     End Sub
 

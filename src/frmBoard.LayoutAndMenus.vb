@@ -1831,7 +1831,7 @@ Partial Public Class frmBoard
 
     End Sub
     Private Sub mnuLoadStrat_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuLoadStrat.Click
-        Dim myStrat As New Strat
+        Dim myStrat As Strat
         If myClient.tcpClient.Connected Then
             If myPerson.IsAdmin = False Then Exit Sub
             DrawingBox1.Enabled = False
@@ -1866,9 +1866,7 @@ Partial Public Class frmBoard
                         objBinaryFormatter = New BinaryFormatter()
                         ' A strat may come from someone else: only the types of a strat are made.
                         objBinaryFormatter.Binder = New StratBinder()
-                        Dim myObjOnDisk As Strat
-                        myObjOnDisk = CType(objBinaryFormatter.Deserialize(objFileStream), Strat)
-                        Return myObjOnDisk
+                        Return CType(objBinaryFormatter.Deserialize(objFileStream), Strat)
                     End Using
                 Catch ex As Exception
                     MsgBox(ex.Message, , "QuateTra: Load Strat failure")
@@ -1934,11 +1932,7 @@ Partial Public Class frmBoard
         If myClient.tcpClient.Connected And myPerson.IsAdmin = False Then
             Exit Sub
         Else
-            Dim s As GraphicsItem
-            Dim sp As New StopPoint()
-
-            s = sp
-            DrawingBox1.GraphicsItems.Add(s)
+            DrawingBox1.GraphicsItems.Add(New StopPoint())
         End If
     End Sub
 

@@ -128,7 +128,6 @@ Partial Public Class frmBoard
     End Sub
 
     Private Function RetrieveIP(ByVal address As String) As String
-        Dim Client As New WebClient
         Try
             Dim Request As WebRequest = System.Net.HttpWebRequest.Create(address)
             ' The wait is capped at 5000 ms, so an unreachable host delays startup by at most

@@ -14,8 +14,6 @@ Public Class frmPackInstall
         baseURL = "http://www.mapvault.example/vault/packs/" & strID & "/"
         basePath = My.Application.Info.DirectoryPath & "\Map Packs\" & strID & "\"
 
-        Dim XMLmaster As String = "http://www.mapvault.example/vault/vault.php"
-
         LoadXML(xMaps, "http://www.mapvault.example/vault/maps.php?ID=" & strID)
         LoadXML(xIcons, "http://www.mapvault.example/vault/icons.php?ID=" & strID)
         If xMaps.Item("maps") Is Nothing Or xIcons.Item("icons") Is Nothing Then
@@ -65,7 +63,6 @@ Public Class frmPackInstall
 
         Try
 
-            Dim myClient As New WebClient
             Dim myRequest As WebRequest = WebRequest.Create(address)
             myRequest.Timeout = 5000
             Using objStream As Stream = myRequest.GetResponse.GetResponseStream

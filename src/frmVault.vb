@@ -19,10 +19,8 @@ Public Class frmVault
             If xVault.HasChildNodes AndAlso xVault.FirstChild.HasChildNodes Then
                 PopulateVault()
             End If
-            Exit Sub
         Else
             Me.Close()
-            Exit Sub
         End If
     End Sub
 
@@ -34,7 +32,6 @@ Public Class frmVault
         xmlSetting.IgnoreProcessingInstructions = True
 
         Try
-            Dim wcVault As New WebClient
             Dim wrVault As WebRequest = WebRequest.Create(strURL)
             ' Give up after 5 seconds.
             wrVault.Timeout = 5000
